@@ -43,7 +43,8 @@ Public Class Form1
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim DummyString As String = TextBox1.Text
         Dim leftbracket As Integer = InStr(DummyString, "(")
-        Dim myfunctionname As String = Mid(DummyString, 1, leftbracket - 1)
+        ' With no "(" the name is empty, which no function has.
+        Dim myfunctionname As String = Mid(DummyString, 1, Math.Max(leftbracket - 1, 0))
         Dim counter As Integer = 0
         For Each a As String In methodNames
             If a = myfunctionname Then Exit For
@@ -60,6 +61,10 @@ Public Class Form1
         ' Reads the text after "(" one argument at a time. For "AddTwoNumbers(1,2)", "(" is at 14.
         ' The first pass reads "1" from 15 and moves aa to 16, so Next resumes at 17.
         For aa = leftbracket + 1 To Len(DummyString)
+            If counter2 >= params.Length Then
+                MsgBox("too many arguments  -  try again ")
+                Exit Sub
+            End If
             Dim commapos As Integer = InStr(Mid(DummyString, aa), ",")
             If commapos > 0 Then
                 Dim commapos2 As Integer = commapos - 1

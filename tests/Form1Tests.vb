@@ -58,6 +58,8 @@ Public Class Form1Tests
     <InlineData("getmethodtest(abc,5,2.5)", "result = abc52.5")>
     <InlineData("SaySomething(hello)", "result = I would like to say hello")>
     <InlineData("Nope(1)", "bad function name  -  try again ")>
+    <InlineData("AddTwoNumbers", "bad function name  -  try again ")>
+    <InlineData("AddTwoNumbers(1,2,3)", "too many arguments  -  try again ")>
     <InlineData("AddTwoNumbers(abc,1)", "Specified cast is not valid.")>
     Sub ClickShowsTheResultOrTheMistake(ByVal typed As String, ByVal expected As String)
         Assert.Equal(expected, ClickResult(typed))
