@@ -41,56 +41,56 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim DummyString As String = TextBox1.Text
-        Dim leftbracket As Integer = InStr(DummyString, "(")
+        Dim callText As String = TextBox1.Text
+        Dim leftbracket As Integer = InStr(callText, "(")
         ' With no "(" the name is empty, which no function has.
-        Dim myfunctionname As String = Mid(DummyString, 1, Math.Max(leftbracket - 1, 0))
-        Dim counter As Integer = 0
+        Dim myfunctionname As String = Mid(callText, 1, Math.Max(leftbracket - 1, 0))
+        Dim methodIndex As Integer = 0
         For Each a As String In methodNames
             If a = myfunctionname Then Exit For
-            counter = counter + 1
+            methodIndex = methodIndex + 1
         Next
-        ' The loop leaves counter equal to Count when no name matched.
-        If counter >= methodNames.Count() Then
+        ' The loop leaves methodIndex equal to Count when no name matched.
+        If methodIndex >= methodNames.Count() Then
             MsgBox("bad function name  -  try again ")
             Exit Sub
         End If
-        Dim aa As Integer
-        Dim params(FastInvokeObjectList(counter).NumberOfArguments - 1) As Object
-        Dim counter2 As Integer = 0
+        Dim charPos As Integer
+        Dim params(FastInvokeObjectList(methodIndex).NumberOfArguments - 1) As Object
+        Dim argIndex As Integer = 0
         ' Reads the text after "(" one argument at a time. For "AddTwoNumbers(1,2)", "(" is at 14.
-        ' The first pass reads "1" from 15 and moves aa to 16, so Next resumes at 17.
-        For aa = leftbracket + 1 To Len(DummyString)
-            If counter2 >= params.Length Then
+        ' The first pass reads "1" from 15 and moves charPos to 16, so Next resumes at 17.
+        For charPos = leftbracket + 1 To Len(callText)
+            If argIndex >= params.Length Then
                 MsgBox("too many arguments  -  try again ")
                 Exit Sub
             End If
-            Dim commapos As Integer = InStr(Mid(DummyString, aa), ",")
+            Dim commapos As Integer = InStr(Mid(callText, charPos), ",")
             If commapos > 0 Then
                 Dim commapos2 As Integer = commapos - 1
-                Dim DummyVar As String = Mid(DummyString, aa, commapos2)
-                Dim myvartype As Type = FastInvokeObjectList(counter).MyParameters(counter2).ParameterType
+                Dim argText As String = Mid(callText, charPos, commapos2)
+                Dim myvartype As Type = FastInvokeObjectList(methodIndex).MyParameters(argIndex).ParameterType
                 ' Numeric text goes through Double and is then converted to the parameter's type.
                 ' Any other text is passed as a String.
-                If IsNumeric(DummyVar) = True Then
-                    Dim DoubleVar As Double = CDbl(DummyVar)
-                    params(counter2) = FastInvokeObjectList(counter).TypeConvert(DoubleVar, myvartype)
+                If IsNumeric(argText) = True Then
+                    Dim DoubleVar As Double = CDbl(argText)
+                    params(argIndex) = FastInvokeObjectList(methodIndex).TypeConvert(DoubleVar, myvartype)
                 Else
-                    params(counter2) = DummyVar
+                    params(argIndex) = argText
                 End If
-                counter2 = counter2 + 1
-                aa = aa + (commapos - 1)
+                argIndex = argIndex + 1
+                charPos = charPos + (commapos - 1)
 
             Else
-                ' A length of Len - aa stops one character short of the end, so the closing
+                ' A length of Len - charPos stops one character short of the end, so the closing
                 ' bracket is dropped.
-                Dim DummyVar As String = Mid(DummyString, aa, Len(DummyString) - aa)
-                Dim myvartype As Type = FastInvokeObjectList(counter).MyParameters(counter2).ParameterType
-                If IsNumeric(DummyVar) = True Then
-                    Dim DoubleVar As Double = CDbl(DummyVar)
-                    params(counter2) = FastInvokeObjectList(counter).TypeConvert(DoubleVar, myvartype)
+                Dim argText As String = Mid(callText, charPos, Len(callText) - charPos)
+                Dim myvartype As Type = FastInvokeObjectList(methodIndex).MyParameters(argIndex).ParameterType
+                If IsNumeric(argText) = True Then
+                    Dim DoubleVar As Double = CDbl(argText)
+                    params(argIndex) = FastInvokeObjectList(methodIndex).TypeConvert(DoubleVar, myvartype)
                 Else
-                    params(counter2) = DummyVar
+                    params(argIndex) = argText
                 End If
                 Exit For
             End If
@@ -99,7 +99,7 @@ Public Class Form1
         Next
         ' now invoke the function
         Try
-            Dim result As Object = FastInvokeObjectList(counter).ExecuteDelegate(params)
+            Dim result As Object = FastInvokeObjectList(methodIndex).ExecuteDelegate(params)
             MsgBox("result = " & result)
         Catch ex As Exception
             MsgBox(ex.Message)
